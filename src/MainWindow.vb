@@ -223,7 +223,7 @@ Public Class MainWindow
             picBox.Width = 20
             picBox.Height = 20
             ' Image.FromFile throws if the icon file is missing from the supporting files folder.
-            picBox.Image = Image.FromFile(UF.VA.Path2_SupportingFiles_Application & "\ui_disk_icon.png")
+            picBox.Image = Image.FromFile(IO.Path.Combine(UF.VA.Path2_SupportingFiles_Application, "ui_disk_icon.png"))
             NavigationPanel.Controls.Add(picBox)
 
             Dim hoverPanel As New Panel
@@ -264,7 +264,7 @@ Public Class MainWindow
         setts_pic.Location = New Point(20, NavigationPanel.Height - 50)
         setts_pic.Width = 20
         setts_pic.Height = 19
-        setts_pic.Image = Image.FromFile(UF.VA.Path2_SupportingFiles_Application & "\ui_settings_icon.png")
+        setts_pic.Image = Image.FromFile(IO.Path.Combine(UF.VA.Path2_SupportingFiles_Application, "ui_settings_icon.png"))
         NavigationPanel.Controls.Add(setts_pic)
 
         Dim setts As New LinkLabel
