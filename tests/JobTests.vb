@@ -21,9 +21,11 @@ Public Class JobTests
         ' Neither startup option, so this run makes or removes no shortcut at the filesystem root.
         UF.SettingsSave("General", "LoadType", "9")
         Dim p As Process = RunReBin("")
-        Dim xdotool As Process = Process.Start(New ProcessStartInfo("timeout", "30 xdotool search --sync --name ^ReBin$ key --window %1 Return") With {.UseShellExecute = False})
-        xdotool.WaitForExit()
-        Assert.Equal(0, xdotool.ExitCode)
+        ' The message box is the window named after the program; Return answers it, until ReBin.exe ends.
+        Dim until As Date = Date.Now.AddSeconds(60)
+        Do Until p.WaitForExit(500) Or Date.Now > until
+            Process.Start(New ProcessStartInfo("xdotool", "search --name ^ReBin$ key --window %1 Return") With {.UseShellExecute = False}).WaitForExit()
+        Loop
         Assert.Equal(0, ExitCodeOf(p))
     End Sub
 
@@ -136,7 +138,8 @@ Public Class JobTests
         Raise(bar, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 40, 25, 0))
         Assert.Equal(New Point(start.X + 30, start.Y + 15), w.Location)
         Raise(bar.Controls("UF_minimize"), "OnClick", EventArgs.Empty)
-        ' Bare Xvfb has no window manager to iconify the window: read the state the form was given.
+        ' Bare Xvfb has no window manager to iconify the window, and Mono sets the state back to Normal
+        ' on its next events: read the state the click gave the form.
         Assert.Equal(FormWindowState.Minimized, GetType(Form).GetField("window_state", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(w))
         Raise(bar.Controls("UF_close"), "OnClick", EventArgs.Empty)
         Assert.True(w.IsDisposed)

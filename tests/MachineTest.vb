@@ -73,7 +73,6 @@ Public MustInherit Class MachineTest
     ''' <summary>Raises a control's event as a user's click or drag would, through its On... method.</summary>
     Protected Sub Raise(control As Control, method As String, e As EventArgs)
         control.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(control, {e})
-        Application.DoEvents()
     End Sub
 
     ''' <summary>Closes the next message box as its OK would, and gives its text.</summary>
@@ -95,8 +94,7 @@ Public MustInherit Class MachineTest
 
     ''' <summary>Runs ReBin.exe in this machine's folder; it must end within 60 seconds.</summary>
     Protected Function RunReBin(arguments As String) As Process
-        Dim p As Process = Process.Start(New ProcessStartInfo("mono", """" & GetType(MainWindow).Assembly.Location & """ " & arguments) With {.UseShellExecute = False, .WorkingDirectory = Folder})
-        Return p
+        Return Process.Start(New ProcessStartInfo("mono", """" & GetType(MainWindow).Assembly.Location & """ " & arguments) With {.UseShellExecute = False, .WorkingDirectory = Folder})
     End Function
 
     Protected Function ExitCodeOf(p As Process) As Integer
