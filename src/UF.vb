@@ -86,8 +86,7 @@ Module UF
         While i < lines.Count AndAlso Not lines(i).StartsWith("[") AndAlso Not lines(i).StartsWith(key & "=")
             i += 1
         End While
-        If i < lines.Count AndAlso lines(i).StartsWith(key & "=") Then lines.RemoveAt(i)
-        lines.Insert(i, newLine)
+        If i < lines.Count AndAlso Not lines(i).StartsWith("[") Then lines(i) = newLine Else lines.Insert(i, newLine)
         IO.File.WriteAllLines(LocalPath(file), lines)
     End Sub
 
