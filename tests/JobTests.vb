@@ -20,11 +20,11 @@ Public Class JobTests
         IO.Directory.CreateDirectory("C:")
         ' Neither startup option, so this run makes or removes no shortcut at the filesystem root.
         UF.SettingsSave("General", "LoadType", "9")
-        Dim p As Process = RunReBin("")
+        Dim p As Diagnostics.Process = RunReBin("")
         ' The message box is the window named after the program; Return answers it, until ReBin.exe ends.
         Dim until As Date = Date.Now.AddSeconds(60)
         Do Until p.WaitForExit(500) Or Date.Now > until
-            Process.Start(New ProcessStartInfo("xdotool", "search --name ^ReBin$ key --window %1 Return") With {.UseShellExecute = False}).WaitForExit()
+            Diagnostics.Process.Start(New ProcessStartInfo("xdotool", "search --name ^ReBin$ key --window %1 Return") With {.UseShellExecute = False}).WaitForExit()
         Loop
         Assert.Equal(0, ExitCodeOf(p))
     End Sub
@@ -122,10 +122,22 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub TheRecommendedLinkIsAnEntryOfTheShippedList()
+    Public Sub TheRecommendedLinkIsAnEntryOfTheShippedListAndOpensItsTarget()
         Item("C", "c.txt", 10, 1)
         Dim w As MainWindow = OpenMainWindow()
         Assert.Contains(w.LinkLabel1.Text & "|" & w.LinkLabel1.ImageKey, IO.File.ReadAllLines(IO.Path.Combine(UF.VA.Path2_SupportingFiles_Application, "Links.txt")))
+        ' Where there is no desktop, xdg-open hands the URL to $BROWSER: this one records it.
+        IO.File.WriteAllText("browser", "#!/bin/sh" & vbLf & "echo ""$1"" > """ & Folder & "/opened""" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x browser").WaitForExit()
+        Environment.SetEnvironmentVariable("BROWSER", IO.Path.Combine(Folder, "browser"))
+        Try
+            Raise(w.LinkLabel1, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(w.LinkLabel1.Links(0)))
+            WaitFor(Function() IO.File.Exists("opened") AndAlso IO.File.ReadAllText("opened").EndsWith(vbLf))
+        Finally
+            Environment.SetEnvironmentVariable("BROWSER", Nothing)
+        End Try
+        Assert.Equal(w.LinkLabel1.ImageKey & vbLf, IO.File.ReadAllText("opened"))
+        Assert.False(w.IsDisposed)
     End Sub
 
     <Fact>

@@ -93,11 +93,11 @@ Public MustInherit Class MachineTest
     End Function
 
     ''' <summary>Runs ReBin.exe in this machine's folder; it must end within 60 seconds.</summary>
-    Protected Function RunReBin(arguments As String) As Process
-        Return Process.Start(New ProcessStartInfo("mono", """" & GetType(MainWindow).Assembly.Location & """ " & arguments) With {.UseShellExecute = False, .WorkingDirectory = Folder})
+    Protected Function RunReBin(arguments As String) As Diagnostics.Process
+        Return Diagnostics.Process.Start(New ProcessStartInfo("mono", """" & GetType(MainWindow).Assembly.Location & """ " & arguments) With {.UseShellExecute = False, .WorkingDirectory = Folder})
     End Function
 
-    Protected Function ExitCodeOf(p As Process) As Integer
+    Protected Function ExitCodeOf(p As Diagnostics.Process) As Integer
         If Not p.WaitForExit(60000) Then p.Kill() : Assert.Fail("ReBin.exe did not end")
         Return p.ExitCode
     End Function
