@@ -47,8 +47,8 @@ Public Class ListViewComparer
             ' Both cells must parse as the same type, numbers tried before dates; otherwise they
             ' compare as text. Numerically 9 sorts before 12, as text after it.
             If IsNumeric(string_x) And IsNumeric(string_y) Then
-                Return Val(string_x).CompareTo( _
-                    Val(string_y))
+                Return CDbl(string_x).CompareTo( _
+                    CDbl(string_y))
             ElseIf IsDate(string_x) And IsDate(string_y) Then
                 Return DateTime.Parse(string_x).CompareTo( _
                     DateTime.Parse(string_y))
@@ -58,8 +58,8 @@ Public Class ListViewComparer
         Else
             ' Descending swaps the operands rather than negating the result.
             If IsNumeric(string_x) And IsNumeric(string_y) Then
-                Return Val(string_y).CompareTo( _
-                    Val(string_x))
+                Return CDbl(string_y).CompareTo( _
+                    CDbl(string_x))
             ElseIf IsDate(string_x) And IsDate(string_y) Then
                 Return DateTime.Parse(string_y).CompareTo( _
                     DateTime.Parse(string_x))

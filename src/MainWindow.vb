@@ -466,6 +466,8 @@ Public Class MainWindow
     End Sub
 
     Private Sub RadioButton2_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles RadioButton2.CheckedChanged
+        ' Unchecking, when the other option is picked, leaves the shortcut to that option's handler.
+        If Not RadioButton2.Checked Then Exit Sub
         UF.SettingsSave("General", "LoadType", "1")
         Try
             ' The startup shortcut starts this program with the "tray" argument. If it cannot be
@@ -549,6 +551,8 @@ Public Class MainWindow
         ListView1.Columns(0).Text = UF.getTranslation("P026")
         ListView1.Columns(1).Text = UF.getTranslation("P027")
         ListView1.Columns(2).Text = UF.getTranslation("P028")
+        ' The headers lose their sort prefix, so no column is remembered as sorted.
+        m_SortingColumn = Nothing
         ListView1.Items.Clear()
         UF_Interface.panelZShow(panelBINinfo, Me, NavigationPanel.Width)
         Dim currentDayUnix As Long = UF.GetUnixTime(DateTime.Now)

@@ -104,6 +104,8 @@ Module ReBinaProcedures
             Using sOut As System.IO.StreamReader = p.StandardOutput
                 LastMETA = sOut.ReadToEnd
             End Using
+            p.WaitForExit()
+            p.Close()
             UF.SettingsSave("Cache", "mountvol.exe", LastMETA)
         End If
         Bins_Count = 0
@@ -146,6 +148,7 @@ Module ReBinaProcedures
                         ' Hashtable.Add throws if the same GUID is listed twice.
                         BinsArray_DiskLetters.Add(GUID, DiskDrive)
                         Bins_Count += 1
+                        regKeyWords.Close()
                     End If
 
                 End If
@@ -214,7 +217,7 @@ Module ReBinaProcedures
         Dim objBin As Shell32.Folder
         Dim atime As Date
         Dim ltime As Long
-        Dim oItem As Shell32.FolderItem
+        Dim oItem As Shell32.FolderItem2
         Dim DirHasChildren As String
         objBin = oShell.NameSpace(Shell32.ShellSpecialFolderConstants.ssfBITBUCKET)
         CurrentCRC32 = ""
@@ -249,8 +252,9 @@ Module ReBinaProcedures
         Dim forDirCompare As Long
         i = 0
         For Each oItem In objBin.Items
-            atime = System.IO.File.GetCreationTime(oItem.Path)
-            ' Seconds since 1970-01-01, measured from the local creation time.
+            ' The deletion date, as the bin keeps it: a move into the bin keeps the creation time.
+            atime = oItem.ExtendedProperty("System.Recycle.DateDeleted")
+            ' Seconds since 1970-01-01, measured from the local deletion time.
             ltime = CLng((atime - New System.DateTime(1970, 1, 1, 0, 0, 0)).TotalSeconds)
 
             DirHasChildren = "N"
@@ -265,7 +269,7 @@ Module ReBinaProcedures
                 ' if the INI file they reside in will get too big (its initialization will start lagging the program),
                 ' new revisions could "cut the slices" automatically, ie. create a new INI file.
                 dirSize = 0
-                ' The path and creation time are hashed together, so a different item later
+                ' The path and deletion time are hashed together, so a different item later
                 ' recycled at the same path gets its own cache key.
                 forDir = oItem.Path & CStr(ltime)
                 forDir = UF.GetCRC32string(forDir)
@@ -445,7 +449,8 @@ Module ReBinaProcedures
                                 System.IO.Directory.Delete(aPart(2), True)
                             End If
                         Catch ex As Exception
-                            ' just go on
+                            ' Nothing was freed: go on with the next item.
+                            Continue For
                         End Try
 
                         ' The size field is stored as text and is converted implicitly to Long.
@@ -474,7 +479,8 @@ Module ReBinaProcedures
 
             Dim TheMaxDays As String
             TheMaxDays = TheNewMaxDaysHash.Item(aps)
-            If Len(aps) = 1 Then
+            ' Items on a volume outside the letter table have no day limit and are left alone.
+            If Len(aps) = 1 And TheNewMaxDaysHash.ContainsKey(aps) Then
 
                 Dim flag_delete As Boolean = False
                 ' Algorithm 1 - continue

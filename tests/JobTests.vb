@@ -61,14 +61,21 @@ Public Class JobTests
         Item("C", "c3", 600000, 1)
         Item("D", "d-old", 1000, 11)
         Item("D", "d-new", 1000, 9)
+        ' Created long ago, deleted today: its record beside it holds the deletion time.
+        Item("D", "$Rrecent", 1000, 30)
+        Item("D", "$Irecent", 1, 0)
+        Item("E", "e-new", 10, 1)
         Dim w As MainWindow = OpenMainWindow()
+        ' A volume without its bin key leaves the letter table; its items stay.
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\BitBucket\Volume\{" & GuidOf("E") & "}")
         w.NumericUpDown2.Value = 1
         Raise(DiskEntry(w, "D"), "OnClick", EventArgs.Empty)
         w.NumericUpDown1.Value = 10
         Raise(DiskEntry(w, "C"), "OnClick", EventArgs.Empty)
         w.Button1.PerformClick()
         Assert.Equal({"c3"}, ItemsLeft("C"))
-        Assert.Equal({"d-new"}, ItemsLeft("D"))
+        Assert.Equal({"$Irecent", "$Rrecent", "d-new"}, ItemsLeft("D"))
+        Assert.Equal({"e-new"}, ItemsLeft("E"))
         Assert.Equal("space taken 600,000 / 60%", w.Label3.Text)
     End Sub
 
@@ -88,6 +95,10 @@ Public Class JobTests
         Raise(w.ListView1, "OnColumnClick", New ColumnClickEventArgs(1))
         Assert.Equal({"a.txt", "f", "b.txt"}, w.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
         Assert.Equal("< Size", w.ListView1.Columns(1).Text)
+        ' Reopened, the list shows plain headers, and a click sorts from there.
+        Raise(w.Button3, "OnClick", EventArgs.Empty)
+        Raise(w.ListView1, "OnColumnClick", New ColumnClickEventArgs(1))
+        Assert.Equal("> Size", w.ListView1.Columns(1).Text)
     End Sub
 
     <Fact>
