@@ -49,7 +49,7 @@ Module ReBinaProcedures
         Dim LastMETA As String
         Dim p As System.Diagnostics.Process
         Dim AllDrives As System.IO.DriveInfo() = System.IO.DriveInfo.GetDrives()
-        Dim myArrayMB() As String
+        Dim volumeParts() As String
         Dim i As Long
         Dim j As Long
         Dim aPart() As String
@@ -57,8 +57,7 @@ Module ReBinaProcedures
         Dim GUIDsplit1() As String
         Dim GUIDsplit2() As String
         Dim DiskDrive As String
-        Dim HasFS As Boolean = False
-        Dim cacohi As Boolean
+        Dim UseCachedOutput As Boolean = False
 
         ' 86400 seconds is one day. When this passes, both cached values are blanked, forcing a
         ' fresh mountvol run below.
@@ -71,21 +70,21 @@ Module ReBinaProcedures
             If d.IsReady And d.DriveType = IO.DriveType.Fixed Then
                 ' The fingerprint covers only ready fixed drives, so any label, format or root
                 ' change invalidates the cached mountvol output.
-                METABIN = METABIN & d.VolumeLabel.ToString & d.DriveFormat.ToString & d.Name.ToString & d.RootDirectory.ToString
+                METABIN = METABIN & d.VolumeLabel & d.DriveFormat & d.Name & d.RootDirectory.ToString
             End If
         Next
         METABIN = UF.GetCRC32string(METABIN)
         LastCRC32 = UF.SettingsGet("Cache", "DrivesCRC32")
         ' The length test keeps an empty stored value from ever counting as a match.
         If LastCRC32 = METABIN And Len(LastCRC32) > 0 Then
-            HasFS = True
+            UseCachedOutput = True
         End If
         UF.SettingsSave("Cache", "DrivesCRC32", METABIN)
 
         LastMETA = UF.SettingsGet("Cache", "mountvol.exe")
         ' Even with unchanged drives, an empty cached output forces mountvol to run again.
         If Len(LastMETA) = 0 Then
-            HasFS = False
+            UseCachedOutput = False
         End If
 
         If theReportLabel IsNot Nothing Then
@@ -93,7 +92,7 @@ Module ReBinaProcedures
             Application.DoEvents()
         End If
 
-        If Not HasFS Then
+        If Not UseCachedOutput Then
             p = New System.Diagnostics.Process()
             Dim psi As System.Diagnostics.ProcessStartInfo = New System.Diagnostics.ProcessStartInfo("mountvol.exe", "")
             psi.CreateNoWindow = True
@@ -125,8 +124,8 @@ Module ReBinaProcedures
             If aPart(j).IndexOf("\\?\") > -1 Then
                 ' A volume line such as "\\?\Volume{GUID}\" splits into "", "", "?",
                 ' "Volume{GUID}", so the GUID is in element 3.
-                myArrayMB = aPart(j).Split("\")
-                GUID = myArrayMB(3)
+                volumeParts = aPart(j).Split("\")
+                GUID = volumeParts(3)
                 GUIDsplit1 = GUID.Split("{")
                 GUIDsplit2 = GUIDsplit1(1).Split("}")
                 GUID = GUIDsplit2(0)
@@ -142,13 +141,13 @@ Module ReBinaProcedures
                 If Len(GUID) = 36 And Len(DiskDrive) = 1 Then
 
                     ' Only volumes that have a per-user Recycle Bin key are kept.
-                    Dim regKeyWords As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\BitBucket\Volume\{" & GUID & "}")
-                    If regKeyWords Is Nothing Then
+                    Dim binKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\BitBucket\Volume\{" & GUID & "}")
+                    If binKey Is Nothing Then
                     Else
                         ' Hashtable.Add throws if the same GUID is listed twice.
                         BinsArray_DiskLetters.Add(GUID, DiskDrive)
                         Bins_Count += 1
-                        regKeyWords.Close()
+                        binKey.Close()
                     End If
 
                 End If
@@ -156,8 +155,7 @@ Module ReBinaProcedures
         Next
 
         ' The bin capacity in the registry is rewritten at most once per day.
-        cacohi = UF.MayIrun("CacheMaxCapacity", 86400, True)
-        If cacohi Then
+        If UF.MayIrun("CacheMaxCapacity", 86400, True) Then
             updateOSsettingsForMaxCapacity()
         End If
 
@@ -346,16 +344,14 @@ Module ReBinaProcedures
 
     Private Sub updateOSsettingsForMaxCapacity()
 
-        Dim di As DictionaryEntry
         Dim AllDrives As System.IO.DriveInfo() = System.IO.DriveInfo.GetDrives()
         Dim entry As DictionaryEntry
         Dim VolumeSize As Long
         Dim d As System.IO.DriveInfo
         Dim myHKCU As RegistryKey
 
-        For Each di In BinsArray_DiskLetters
+        For Each entry In BinsArray_DiskLetters
 
-            entry = di
             VolumeSize = 0
             For Each d In AllDrives
                 If d.Name = entry.Value & ":\" Then
@@ -384,15 +380,12 @@ Module ReBinaProcedures
         Dim CheckSizeForDiskResult As Long
         Dim TheNewMaxDaysHash As New Hashtable
         Dim TheNewMaxSizeHash As New Hashtable
-        Dim di As DictionaryEntry
         Dim entry As DictionaryEntry
         Dim ltime As Long
         Dim u_maxDays As String
         Dim u_maxSize As String
         Dim u_maxProcentaj As String
-        For Each di In BinsArray_DiskLetters
-
-            entry = di
+        For Each entry In BinsArray_DiskLetters
 
             u_maxDays = UF.SettingsGet("Disks", entry.Key & "-MAX_DAYS_TO_KEEP")
             If Len(u_maxDays) = 0 Or Not IsNumeric(u_maxDays) Then
@@ -426,8 +419,7 @@ Module ReBinaProcedures
 
         ltime = UF.GetUnixTime(Date.Now)
 
-        For Each di In BinsArray_DiskLetters
-            entry = di
+        For Each entry In BinsArray_DiskLetters
             ' A negative result is the excess. Example: a 5,000,000,000 limit with 6,200,000,000
             ' taken leaves 1,200,000,000 to remove.
             CheckSizeForDiskResult = TheNewMaxSizeHash.Item(entry.Value) - BinsArray_SpaceTaken.Item(entry.Key)
@@ -465,7 +457,7 @@ Module ReBinaProcedures
         Next
 
         Dim ptime As Long
-        Dim aps As String
+        Dim diskL As String
         ' This age pass walks the same list, including items the size pass already removed.
         ' Deleting those throws, and the Try passes over them.
         For Each it As String In TheBIN
@@ -474,13 +466,13 @@ Module ReBinaProcedures
             ' Algorithm 1
             ' Delete everything for a disk, except the default
             ' Delete everything, except used space - MaxSizeOfRecyleBin
-            aps = Mid(aPart(2), 1, 1)
+            diskL = Mid(aPart(2), 1, 1)
             ptime = Int(ltime - aPart(0))
 
             Dim TheMaxDays As String
-            TheMaxDays = TheNewMaxDaysHash.Item(aps)
+            TheMaxDays = TheNewMaxDaysHash.Item(diskL)
             ' Items on a volume outside the letter table have no day limit and are left alone.
-            If Len(aps) = 1 And TheNewMaxDaysHash.ContainsKey(aps) Then
+            If Len(diskL) = 1 And TheNewMaxDaysHash.ContainsKey(diskL) Then
 
                 Dim flag_delete As Boolean = False
                 ' Algorithm 1 - continue
