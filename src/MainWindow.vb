@@ -151,8 +151,7 @@ Public Class MainWindow
         ' Shows only the marker panel of exceptThis. A letter without a panel makes the cast yield
         ' Nothing and the Visible access throw, which the empty Catch ignores.
         For Each item As DictionaryEntry In ReBinaProcedures.BinsArray_DiskLetters
-            Dim arr = item
-            Dim diskLetter As String = CStr(arr.Value)
+            Dim diskLetter As String = item.Value
             Try
                 hoverPanel1 = CType(NavigationPanel.Controls.Item(diskLetter & "_hoverPanel"), Panel)
                 If diskLetter = exceptThis Then
@@ -201,17 +200,15 @@ Public Class MainWindow
         ' Sorted so the disks appear in letter order.
         Array.Sort(strarray)
 
-        For Each item In strarray
+        For Each sel_disk As String In strarray
 
-            Dim sel_disk As String = CStr(item)
             Dim itm As String = ""
 
             ' Reverse lookup from letter to key; if two keys share a letter the last one wins, and
             ' if none matches itm stays empty and refreshDiskInfoInThePanel does nothing.
             For Each item2 As DictionaryEntry In ReBinaProcedures.BinsArray_DiskLetters
-                Dim arr = item2
-                If arr.Value = sel_disk Then
-                    itm = CStr(arr.Key)
+                If item2.Value = sel_disk Then
+                    itm = item2.Key
                 End If
             Next
 
@@ -281,14 +278,12 @@ Public Class MainWindow
 
         REM ** select default value - as the first
 
-        For Each item In strarray
-            Dim sel_disk As String = CStr(item)
+        For Each sel_disk As String In strarray
             Dim itm As String = ""
 
             For Each item2 As DictionaryEntry In ReBinaProcedures.BinsArray_DiskLetters
-                Dim arr = item2
-                If arr.Value = sel_disk Then
-                    itm = CStr(arr.Key)
+                If item2.Value = sel_disk Then
+                    itm = item2.Key
                 End If
             Next
 
@@ -526,8 +521,7 @@ Public Class MainWindow
 
                 If UF.CheckFolder(i.ImageKey) = True Then
                     Try
-                        Dim dirName As String = i.ImageKey
-                        IO.Directory.Delete(dirName, True)
+                        IO.Directory.Delete(i.ImageKey, True)
                     Catch ex As Exception
                         MsgBox(ex.Message, MsgBoxStyle.Exclamation, UF.VA.SoftwareTitle)
                     End Try
@@ -557,8 +551,7 @@ Public Class MainWindow
         UF_Interface.panelZShow(panelBINinfo, Me, NavigationPanel.Width)
         Dim currentDayUnix As Long = UF.GetUnixTime(DateTime.Now)
         Dim stop_ctr As Long
-        For Each item In ReBinaProcedures.TheBIN
-            Dim line As String = item
+        For Each line As String In ReBinaProcedures.TheBIN
             ' Each entry is split on "|": field 0 is seconds since the Unix epoch, 1 fills the
             ' second column, 2 is the path whose first character is the disk letter, 3 is the name
             ' shown first.
@@ -566,9 +559,7 @@ Public Class MainWindow
             Dim disk As String = Mid((sp(2)), 1, 1)
             ' The time is counted from the epoch with no time-zone conversion, so it shows as
             ' stored.
-            Dim fdu As New DateTime(1970, 1, 1, 0, 0, 0)
-            Dim jdu As DateTime = fdu
-            Dim OrigDateDel = jdu.AddSeconds(sp(0))
+            Dim OrigDateDel = New DateTime(1970, 1, 1, 0, 0, 0).AddSeconds(sp(0))
 
             ' Only entries on the disk shown in DiskL are listed.
             If Len(disk) = 1 And DiskL.Text = disk Then
